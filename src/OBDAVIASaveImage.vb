@@ -47,11 +47,11 @@ Public NotInheritable Class OBDAVIASaveImage
             End If
             Dim data As Byte() = CreateImage(objControl, Scale, Quality, imageType)
             ' FileMode.Create replaces any existing file of the same name.
-            Dim fileStream__1 As FileStream = New FileStream(strFileName, FileMode.Create)
-            'Write image to disk. 
-            fileStream__1.Write(data, 0, data.Length)
-            'Close the stream
-            fileStream__1.Close()
+            ' The stream is closed at End Using, also when the write fails.
+            Using fileStream__1 As FileStream = New FileStream(strFileName, FileMode.Create)
+                'Write image to disk. 
+                fileStream__1.Write(data, 0, data.Length)
+            End Using
             MessageBox.Show("Window Image Saved. " + strFileName, "Save Data", MessageBoxButton.OK, MessageBoxImage.Information)
         Catch ex As Exception
             MessageBox.Show("Error Saving Image to disk.(OBDAVIA)", "Disk Error", MessageBoxButton.OK, MessageBoxImage.Error)
