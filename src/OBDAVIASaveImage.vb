@@ -48,9 +48,9 @@ Public NotInheritable Class OBDAVIASaveImage
             Dim data As Byte() = CreateImage(objControl, Scale, Quality, imageType)
             ' FileMode.Create replaces any existing file of the same name.
             ' The stream is closed at End Using, also when the write fails.
-            Using fileStream__1 As FileStream = New FileStream(strFileName, FileMode.Create)
+            Using fileStream As FileStream = New FileStream(strFileName, FileMode.Create)
                 'Write image to disk. 
-                fileStream__1.Write(data, 0, data.Length)
+                fileStream.Write(data, 0, data.Length)
             End Using
             MessageBox.Show("Window Image Saved. " + strFileName, "Save Data", MessageBoxButton.OK, MessageBoxImage.Information)
         Catch ex As Exception
