@@ -99,10 +99,8 @@ Public NotInheritable Class OBDAVIASaveImage
         Dim sourceBrush As New VisualBrush(source)
 
         Dim visual As New DrawingVisual()
-        Dim ctx As DrawingContext
 
-        ctx = visual.RenderOpen()
-        Using ctx
+        Using ctx As DrawingContext = visual.RenderOpen()
             ' The transform is pushed before drawing, so the rectangle drawn at the unscaled size
             ' fills the scaled bitmap.
             ctx.PushTransform(New ScaleTransform(Scale, Scale))
