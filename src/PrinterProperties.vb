@@ -87,11 +87,11 @@ Public Class PrinterProperties
     End Property
     Private m_PrintForeground As Color
 
-    Public Property PrintStretch() As System.Windows.media.Stretch
+    Public Property PrintStretch() As System.Windows.Media.Stretch
         Get
             Return m_PrintStretch
         End Get
-        Set(value As System.Windows.media.Stretch)
+        Set(value As System.Windows.Media.Stretch)
             m_PrintStretch = value
         End Set
     End Property
